@@ -15,7 +15,7 @@ Public NotInheritable Class ObjectSerializer
   ''' </summary>
   ''' <param name="objectToSerialize">Object to be serialized</param>
   ''' <returns>Serialized string.</returns>
-  Public Shared Function Serialize(ByVal objectToSerialize As Object) As String
+  Public Shared Function Serialize(Of T)(ByVal objectToSerialize As T) As String
     Dim encoded As [String] = String.Empty
     Try
       Dim stringWriter As New StringWriter()
