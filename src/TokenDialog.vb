@@ -94,6 +94,7 @@ Public Class TokenDialog
         Token.Name = uiTokenName.Text
         Token.DateValue = uiDateValueToken.Text
         Token.WorkDayCheck = uiWorkdayCheck.Checked
+        Token.HolidayCheck = uiHolidayCheck.Checked
     End Sub
 
 

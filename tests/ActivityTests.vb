@@ -98,16 +98,4 @@ Public Class ActivityTests
             File.Delete(licenseFile)
         End Try
     End Sub
-
-    ''' <summary>The host's part in Publish: each property goes to the activity that runs.</summary>
-    Private Class Publisher
-        Implements Laserfiche.Workflow.ComponentModel.IWorkflowProxyPublisher
-        Private ReadOnly _activity As Object
-        Public Sub New(activity As Object)
-            _activity = activity
-        End Sub
-        Public Sub AssignToProperty(proxy As Object, propertyName As String, value As Object) Implements Laserfiche.Workflow.ComponentModel.IWorkflowProxyPublisher.AssignToProperty
-            _activity.GetType().GetProperty(propertyName).SetValue(_activity, value)
-        End Sub
-    End Class
 End Class

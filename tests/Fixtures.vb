@@ -18,3 +18,15 @@ Friend Module Fixtures
             Select(Function(t) ObjectSerializer.Deserialize(Of TokenClass)(t)).ToList()
     End Function
 End Module
+
+''' <summary>The host's part in Publish: each property goes to the activity that runs.</summary>
+Friend Class Publisher
+    Implements Laserfiche.Workflow.ComponentModel.IWorkflowProxyPublisher
+    Private ReadOnly _activity As Object
+    Public Sub New(activity As Object)
+        _activity = activity
+    End Sub
+    Public Sub AssignToProperty(proxy As Object, propertyName As String, value As Object) Implements Laserfiche.Workflow.ComponentModel.IWorkflowProxyPublisher.AssignToProperty
+        _activity.GetType().GetProperty(propertyName).SetValue(_activity, value)
+    End Sub
+End Class
