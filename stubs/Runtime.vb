@@ -58,8 +58,11 @@ Namespace Laserfiche
 
         Public ReadOnly Property IsHoliday As Boolean
             Get
-                Return _holidays.Any(Function(h) Not h.Ignore AndAlso Not h.IsCustomFormula AndAlso
-                                         StartOf(h) <= _value AndAlso _value < StartOf(h).AddDays(Math.Max(h.Duration, 1)))
+                Return _holidays.Any(Function(h)
+                                         If h.Ignore OrElse h.IsCustomFormula Then Return False
+                                         Dim start As Date = StartOf(h)
+                                         Return start <= _value AndAlso _value < start.AddDays(Math.Max(h.Duration, 1))
+                                     End Function)
             End Get
         End Property
 
