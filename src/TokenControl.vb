@@ -79,7 +79,7 @@ Public Class TokenControl
                 End If
             End Using
         Catch ex As Exception
-
+            Laserfiche.UI.LfMessageBox.Show(ex.Message, "Error", Laserfiche.UI.LfMessageBoxConfiguration.IconError)
         Finally
             Editing = False
             uiTokenPanel.Invalidate()

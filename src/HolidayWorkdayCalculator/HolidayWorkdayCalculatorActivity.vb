@@ -25,10 +25,11 @@ Namespace HolidayWorkdayCalculator
             If args.Name.Contains("LogicNP.CryptoLicensing") Then
                 For Each resName As String In System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceNames()
                     If resName.EndsWith("LogicNP.CryptoLicensing.dll") Then
-                        Dim stm As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(resName)
-                        Dim assemblyData As Byte() = New Byte(CType(stm.Length, Integer)) {}
-                        stm.Read(assemblyData, 0, assemblyData.Length)
-                        Return System.Reflection.Assembly.Load(assemblyData)
+                        Using stm As System.IO.Stream = System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(resName)
+                            Dim assemblyData As Byte() = New Byte(CType(stm.Length, Integer)) {}
+                            stm.Read(assemblyData, 0, assemblyData.Length)
+                            Return System.Reflection.Assembly.Load(assemblyData)
+                        End Using
                     End If
                 Next
             End If
@@ -96,7 +97,7 @@ Namespace HolidayWorkdayCalculator
                             ' The range covers EasterDuration days starting on Easter Sunday. For
                             ' example, Easter on April 20 with a duration of 2 covers April 20 and
                             ' 21.
-                            If EasterSunday <= DateValue And DateValue <= EasterSunday.AddDays(EasterDuration - 1) Then
+                            If EasterSunday <= DateValue And DateValue < EasterSunday.AddDays(EasterDuration) Then
                                 IsEasterHoliday = True
                                 executionContext.SetToken(CurrentToken.Name & "_IsHoliday", True, IsEasterHoliday)
                             End If
