@@ -130,17 +130,15 @@ Namespace HolidayWorkdayCalculator.HolidayWorkdayCalculator
 
             Dim ts As List(Of String)
             Dim newList As New List(Of String)
-            Dim batata As String
+            Dim serializedToken As String
             Dim updatedToken As String = Nothing
 
             tokenCollection = ObjectSerializer.Deserialize(Of TokenCollection)(TokenList)
             ts = tokenCollection.SerializedTokens
             For i As Integer = 0 To ts.Count - 1
-                batata = ts(i)
-                If TryUpdateNameOfTokens(batata, oldName, newName, part, data, updatedToken) Then
-                    Dim tokenCopy As String = CStr(batata.Clone())
-                    tokenCopy = updatedToken
-                    newList.Add(tokenCopy)
+                serializedToken = ts(i)
+                If TryUpdateNameOfTokens(serializedToken, oldName, newName, part, data, updatedToken) Then
+                    newList.Add(updatedToken)
                     renamed = True
                 Else
                     newList.Add(ts(i))
