@@ -56,8 +56,7 @@ Namespace HolidayWorkdayCalculator
         Protected Overrides Function Execute(executionContext As System.Workflow.ComponentModel.ActivityExecutionContext) As System.Workflow.ComponentModel.ActivityExecutionStatus
             Try
                 Dim LicenseObject As CryptoLicense = LicenseModule.CreateLicense
-                Dim IsHtmlFormat As Boolean = False
-                Dim WorkweekList As New List(Of System.DayOfWeek)()
+                Dim WeekendList As New List(Of System.DayOfWeek)()
                 Dim HolidayList As New List(Of Laserfiche.Holiday)()
                 ' TokenList holds a serialized TokenCollection, and each of its entries is itself
                 ' a serialized TokenClass.
@@ -74,7 +73,7 @@ Namespace HolidayWorkdayCalculator
                 End If
 
                 'get holiday and workdays from BP server
-                ConfigureBpAccess(HolidayList, WorkweekList, CheckforEaster, EasterDuration)
+                ConfigureBpAccess(HolidayList, WeekendList, CheckforEaster, EasterDuration)
 
                 For Each TokenString As String In Tokens.SerializedTokens
                     Dim CurrentToken As TokenClass = ObjectSerializer.Deserialize(Of TokenClass)(TokenString)
@@ -85,7 +84,7 @@ Namespace HolidayWorkdayCalculator
                     Dim IsWorkdayCheck As Boolean = CBool(CurrentToken.WorkDayCheck)
                     Dim IsHolidayCheck As Boolean = CurrentToken.HolidayCheck
 
-                    Dim XDate As New Laserfiche.XDateTime(DateValue, Laserfiche.XDateTimeType.Date, WorkweekList, HolidayList)
+                    Dim XDate As New Laserfiche.XDateTime(DateValue, Laserfiche.XDateTimeType.Date, WeekendList, HolidayList)
                     If IsWorkdayCheck Then
                         executionContext.SetToken(CurrentToken.Name & "_IsWorkday", True, XDate.IsWorkDay)
                     End If
