@@ -16,12 +16,12 @@ Public NotInheritable Class ObjectSerializer
   ''' <param name="objectToSerialize">Object to be serialized</param>
   ''' <returns>Serialized string.</returns>
   Public Shared Function Serialize(Of T)(ByVal objectToSerialize As T) As String
-    Dim encoded As [String] = String.Empty
+    Dim encoded As String = String.Empty
     Try
       Dim stringWriter As New StringWriter()
       ' The serializer uses the runtime type, so a derived object is written as itself. A Nothing
       ' argument throws here and ends in the Catch.
-      Dim xmlSerializer As New XmlSerializer(objectToSerialize.[GetType]())
+      Dim xmlSerializer As New XmlSerializer(objectToSerialize.GetType())
       xmlSerializer.Serialize(stringWriter, objectToSerialize)
 
       encoded = stringWriter.ToString()
