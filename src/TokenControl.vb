@@ -63,10 +63,8 @@ Public Class TokenControl
         Try
             ' Keeps the highlight on while the modal dialog is open, even after the mouse leaves.
             Editing = True
-            Dim t1 As TokenCollection = ObjectSerializer.Deserialize(Of TokenCollection)(Value)
             uiTokenPanel.Invalidate()
             Dim tokenNames As New List(Of String)
-            Dim CurrentToken As New TokenClass
             ' Every control in the parent is cast to TokenControl. The list includes this token's
             ' own name.
             For Each tok As TokenControl In Me.Parent.Controls
@@ -103,7 +101,6 @@ Public Class TokenControl
         Dim TokenFontBold As New Font("Microsoft Sans Serif", 9, FontStyle.Bold)
         Dim FieldFont As New Font("Microsoft Sans Serif", 8.25, FontStyle.Regular)
 
-        Dim TextHeight As Integer = 16
         TextRenderer.DrawText(e.Graphics, Token.Name, TokenFontBold, Point.Empty, Color.Black)
         If ShowDetail Then
             ' Height is reset on every repaint so it follows ShowDetail.
@@ -128,7 +125,6 @@ Public Class TokenControl
             ' inside: 290 wide draws x 0 to 289.
             e.Graphics.DrawRectangle(p, 0, 0, uiTokenPanel.Width - PenWidth, uiTokenPanel.Height - PenWidth)
         End Using
-        borderColor = Nothing
         ' Keeps the delete button flush with the border: 290 - 18 - 1 = 271.
         uiDeletePanel.Left = uiTokenPanel.Width - uiDeletePanel.Width - PenWidth
 
