@@ -51,7 +51,7 @@ Public Class EditControl
             RedrawContainer()
 
         Catch ex As Exception
-            LfMessageBox.Show(ex.Message, "Error", CType(3, LfMessageBoxConfiguration))
+            LfMessageBox.Show(ex.Message, "Error", LfMessageBoxConfiguration.IconError)
         End Try
 
     End Sub
@@ -97,7 +97,7 @@ Public Class EditControl
 
 
         Catch ex As Exception
-            LfMessageBox.Show(ex.Message, "Error", CType(3, LfMessageBoxConfiguration))
+            LfMessageBox.Show(ex.Message, "Error", LfMessageBoxConfiguration.IconError)
         Finally
             Me.ResumeLayout()
         End Try
@@ -124,7 +124,7 @@ Public Class EditControl
             RedrawContainer()
             Save()
         Catch ex As Exception
-            LfMessageBox.Show(ex.Message, "Error", CType(3, LfMessageBoxConfiguration))
+            LfMessageBox.Show(ex.Message, "Error", LfMessageBoxConfiguration.IconError)
         End Try
     End Sub
 
@@ -173,7 +173,7 @@ Public Class EditControl
             End Using
 
         Catch ex As Exception
-            LfMessageBox.Show(ex.Message, "Error", CType(3, LfMessageBoxConfiguration))
+            LfMessageBox.Show(ex.Message, "Error", LfMessageBoxConfiguration.IconError)
         End Try
 
     End Sub
