@@ -67,7 +67,7 @@ Public Class TokenDialog
         IsReady = True
     End Sub
 
-    Private Sub uiTokenNameTextBox_TextChanged(sender As Object, e As EventArgs) Handles uiTokenName.TextChanged
+    Private Sub uiTokenName_TextChanged(sender As Object, e As EventArgs) Handles uiTokenName.TextChanged
         If IsReady Then
             Dim DuplicateName As Boolean = False
             ' An empty name is flagged the same way as a duplicate: OK is disabled and the icon
